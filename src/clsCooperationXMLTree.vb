@@ -696,7 +696,7 @@ Public Class clsCooperationXMLTree
                         Call MoveXMLNode(dragNode, dropTargetNode, DBN_Const.ATTRIBUTESQLTYPENAME)  'Xmlノードを並び替え
                         dropTargetNode.Parent.Nodes.Insert(dropTargetNode.Index + 1, copiedNode)
                 End Select
-                dropTarget.Nodes.Remove(dragNode)
+                dragNode.Remove()
                 dropTarget.SelectedNode = copiedNode
                 ' The moved node is expanded so its contents can be seen at the new place.
                 dropTarget.SelectedNode.ExpandAll()

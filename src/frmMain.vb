@@ -28,6 +28,24 @@ Public Class frmMain
 #End Region
 #Region "event"
     '=========================================================================
+    '= 名  称 : frmMain_Load
+    '= 機  能 : SQL一覧ツリーの読み込みとイベントの接続
+    '= 注  意 :
+    '= 履  歴 :
+    '=========================================================================
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        gclsXMLTree = New clsCooperationXMLTree(SQLFILENAME, trvSql)
+        AddHandler trvSql.AfterExpand, AddressOf gclsXMLTree.TreeView_AfterExpand
+        AddHandler trvSql.AfterCollapse, AddressOf gclsXMLTree.TreeView_AfterCollapse
+        AddHandler trvSql.BeforeLabelEdit, AddressOf gclsXMLTree.TreeView_BeforeNodeLabelEdit
+        AddHandler trvSql.AfterLabelEdit, AddressOf gclsXMLTree.TreeView_AfterNodeLabelEdit
+        AddHandler trvSql.KeyUp, AddressOf gclsXMLTree.TreeView_KeyUp
+        AddHandler trvSql.ItemDrag, AddressOf gclsXMLTree.TreeView_ItemDrag
+        AddHandler trvSql.DragOver, AddressOf gclsXMLTree.TreeView_DragOver
+        AddHandler trvSql.DragDrop, AddressOf gclsXMLTree.TreeView_DragDrop
+    End Sub
+
+    '=========================================================================
     '= 名  称 : frmMain_Closing
     '= 機  能 : フォーム終了処理
     '= 注  意 :

@@ -66,3 +66,15 @@ Public NotInheritable Class MsgBoxAnswerer
         mtimTick.Dispose()
     End Sub
 End Class
+
+Public Module FormSupport
+
+    ''' <summary>Creates and shows the main window as Main does, so its Load runs.</summary>
+    Public Function ShowMain() As frmMain
+        Dim frm As New frmMain()
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+End Module
