@@ -21,20 +21,24 @@ Public NotInheritable Class TempFolder
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If gclsDBSession.P_DbStatus Then gclsDBSession.ExitSession()
         Environment.CurrentDirectory = mstrOld
         Directory.Delete(Path, True)
     End Sub
 End Class
 
 ''' <summary>
-''' Answers the message boxes that the code under test shows: a WinForms timer ticks inside the
-''' box's modal loop, records its text and closes it with the next answer (OK when none is queued).
+''' Answers the dialogs that the code under test shows modally: a WinForms timer ticks inside the
+''' dialog's modal loop. A message box has its title and text recorded and is closed with the next
+''' queued answer (OK when none is queued); any other modal form is handed to Dialog once.
 ''' </summary>
 Public NotInheritable Class MsgBoxAnswerer
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
     Public ReadOnly Answers As New Queue(Of DialogResult)
+    Public Dialog As Action(Of Form)
+    Private ReadOnly mlstSeen As New List(Of Form)
     Private WithEvents mtimTick As New Timer With {.Interval = 20}
 
     Public Sub New(ParamArray answers() As DialogResult)
@@ -51,11 +55,19 @@ Public NotInheritable Class MsgBoxAnswerer
     End Property
 
     Private Sub mtimTick_Tick(sender As Object, e As EventArgs) Handles mtimTick.Tick
-        For Each frm As Form In Application.OpenForms
-            If frm.GetType().Name = "MessageBoxForm" AndAlso frm.Visible Then
+        For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If Not frm.Visible OrElse mlstSeen.Contains(frm) Then Continue For
+            If frm.GetType().Name = "MessageBoxForm" Then
+                mlstSeen.Add(frm)
                 Dim text = CStr(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm))
                 Texts.Add(frm.Text & ": " & text)
                 frm.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                Exit For
+            ElseIf frm.Modal AndAlso Dialog IsNot Nothing Then
+                mlstSeen.Add(frm)
+                ' Run after this tick returns, so that the timer still ticks in the boxes it shows.
+                Dim act = Dialog
+                frm.BeginInvoke(Sub() act(frm))
                 Exit For
             End If
         Next
@@ -76,5 +88,27 @@ Public Module FormSupport
         Application.DoEvents()
         Return frm
     End Function
+
+    ' The demo user of stubs/start-db.sh, on this machine.
+    Public Const DEMO_USER As String = "demo"
+    Public Const DEMO_PASSWORD As String = "demo_pw"
+    Public Const DEMO_HOST As String = "localhost/demo"
+
+    ''' <summary>Fills the login dialog and presses 接続, as a user does.</summary>
+    Public Sub FillLogin(dlg As Form, strUser As String, strPassword As String, strHost As String)
+        Dim login = DirectCast(dlg, frmLogin)
+        login.txtUname.Text = strUser
+        login.txtPasswd.Text = strPassword
+        login.txtHName.Text = strHost
+        login.btnOK.PerformClick()
+    End Sub
+
+    ''' <summary>Connects the main window through データベース > 接続... and the login dialog.</summary>
+    Public Sub Connect(frm As frmMain, msg As MsgBoxAnswerer)
+        msg.Dialog = Sub(dlg) FillLogin(dlg, DEMO_USER, DEMO_PASSWORD, DEMO_HOST)
+        frm.mniD01.PerformClick()
+        msg.Dialog = Nothing
+        Assert.True(gclsDBSession.P_DbStatus, msg.All)
+    End Sub
 
 End Module
