@@ -37,6 +37,8 @@ Namespace Global.System.Data.OleDb
             ' Oracle user names are not case-sensitive; PostgreSQL keeps them in lower case.
             csbServer.Username = CStr(csbOleDb("User ID")).ToLowerInvariant()
             csbServer.Password = CStr(csbOleDb("Password"))
+            ' OLE DB Services=-4 turns session pooling off.
+            csbServer.Pooling = False
             mconServer = New NpgsqlConnection(csbServer.ConnectionString)
         End Sub
 

@@ -111,6 +111,29 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub LostConnectionEndsTheSession()
+        Using folder As New TempFolder(), msg As New MsgBoxAnswerer()
+            Using frm = ShowMain()
+                Connect(frm, msg)
+                ' The server ends the program's connection, as when it is restarted.
+                Using conOther As New Npgsql.NpgsqlConnection("Host=localhost;Database=demo;Username=" & DEMO_USER & ";Password=" & DEMO_PASSWORD & ";Pooling=false")
+                    conOther.Open()
+                    Using cmd As New Npgsql.NpgsqlCommand("select pg_terminate_backend(pid) from pg_stat_activity where usename = current_user and pid <> pg_backend_pid()", conOther)
+                        cmd.ExecuteNonQuery()
+                    End Using
+                End Using
+
+                frm.txtSql.Text = "select * from dept"
+                frm.ExeSql()
+                Assert.Equal(2, msg.Texts.Count)
+                Assert.False(gclsDBSession.P_DbStatus)
+                Assert.True(String.IsNullOrEmpty(frm.bar_pVersion.Text))
+                Assert.False(frm.mniU01.Enabled)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CsvWritesRowsWithEachDelimiter()
         Using folder As New TempFolder(), msg As New MsgBoxAnswerer()
             Using frm = ShowMain()
