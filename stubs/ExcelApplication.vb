@@ -19,12 +19,8 @@ Public Class ExcelApplication
         End Get
     End Property
 
-    Public Property Visible() As Boolean
-        Get
-            Return mblnVisible
-        End Get
+    Public WriteOnly Property Visible() As Boolean
         Set(ByVal Value As Boolean)
-            mblnVisible = Value
             If Value Then
                 For Each wbkBook As ExcelWorkbook In mwbsBooks.mlstBooks
                     For Each wshSheet As ExcelWorksheet In wbkBook.mdicSheets.Values
@@ -35,7 +31,6 @@ Public Class ExcelApplication
             End If
         End Set
     End Property
-    Private mblnVisible As Boolean
 
 End Class
 
