@@ -101,6 +101,9 @@ Public Class frmLogin
         frmControl.Dispose()
         frmControl = Nothing
 
+        'μリスト更新--------------------------------------------------------------------------------
+        gclsXMLListLogin.Refresh(LISTFILENAME, lstLogin)
+
     End Sub
 
     ''' <summary>

@@ -112,4 +112,35 @@ Public Class ConnectionListTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EntryRegisteredFromTheLoginDialogIsListedAtOnceAndConnects()
+        Using folder As New TempFolder(), msg As New MsgBoxAnswerer()
+            Dim strFilled As String = Nothing
+            msg.Dialog = Sub(dlg)
+                             If TypeOf dlg Is frmControl Then
+                                 Dim frmSet = DirectCast(dlg, frmControl)
+                                 Fill(frmSet, "fourth", DEMO_USER, DEMO_PASSWORD, DEMO_HOST)
+                                 frmSet.btnSet.PerformClick()
+                                 frmSet.btnClose.PerformClick()
+                                 Return
+                             End If
+                             Dim login = DirectCast(dlg, frmLogin)
+                             login.cobSet.PerformClick()
+                             Dim item = login.lstLogin.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = "fourth")
+                             If item Is Nothing Then
+                                 login.btnCnacel.PerformClick()
+                                 Return
+                             End If
+                             item.Selected = True
+                             strFilled = login.txtUname.Text & "|" & login.txtPasswd.Text & "|" & login.txtHName.Text
+                             login.btnOK.PerformClick()
+                         End Sub
+            Using frm = ShowMain()
+                frm.mniD01.PerformClick()
+                Assert.Equal(DEMO_USER & "|" & DEMO_PASSWORD & "|" & DEMO_HOST, strFilled)
+                Assert.True(gclsDBSession.P_DbStatus, msg.All)
+            End Using
+        End Using
+    End Sub
+
 End Class
