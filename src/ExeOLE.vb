@@ -302,7 +302,7 @@ Public Class ExeOLE
                         If oraReader.IsDBNull(lngI) = blnFlag Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
-                            strLine &= strDelimita & oraReader.GetString(lngI) & strDelimita
+                            strLine &= strDelimita & Replace(oraReader.GetString(lngI), strDelimita, strDelimita & strDelimita) & strDelimita
                         End If
 
                     ElseIf strFieldType = "DBTYPE_CHAR" Then
@@ -310,7 +310,7 @@ Public Class ExeOLE
                         If oraReader.IsDBNull(lngI) = blnFlag Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
-                            strLine &= strDelimita & oraReader.GetString(lngI) & strDelimita
+                            strLine &= strDelimita & Replace(oraReader.GetString(lngI), strDelimita, strDelimita & strDelimita) & strDelimita
                         End If
 
                     ElseIf strFieldType = "DBTYPE_DBTIMESTAMP" Then
@@ -352,6 +352,8 @@ Public Class ExeOLE
             clsDBNMessage = New DBNMessage
             clsDBNMessage.Exclamation(Err.Number, Err.Description, "CSV出力")
             clsDBNMessage = Nothing
+            'ファイルを閉じる
+            If Not StrmW Is Nothing Then StrmW.Close()
         End Try
     End Sub
 End Class

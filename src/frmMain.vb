@@ -443,6 +443,10 @@ Public Class frmMain
                 strSql = "SELECT column_name from user_tab_columns where table_name = '" & strTName.Replace("'", "''") & "' order by column_id"
                 'SQLを実行
                 objdr = CType(objExcOLE.ExeSql(strSql, gclsDBSession.oraConn), OleDbDataReader)
+                ' A Nothing reader leaves the column list as it was.
+                If objdr Is Nothing Then
+                    Exit Sub
+                End If
                 '実行結果をListView(表示一覧)に追加
                 objExcOLE.ToListview(objdr, lstColumn)
                 ' The reader is closed before the shared connection runs another query.
@@ -998,6 +1002,11 @@ L0:     objMsg = New DBNMessage
 
         'SQLを実行
         objdr = CType(objExcOle.ExeSql(strSql, gclsDBSession.oraConn), OleDbDataReader)
+
+        ' A Nothing reader leaves the column list empty.
+        If objdr Is Nothing Then
+            Exit Sub
+        End If
 
         '実行結果をListViewに追加
         objExcOle.ToListview(objdr, lstColumn)

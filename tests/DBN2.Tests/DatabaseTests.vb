@@ -40,6 +40,17 @@ Public Class DatabaseTests
                 Assert.Equal({"DEPT", "EMP"}, frm.lstTable.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
                 Assert.Equal({"DEPTNO", "DNAME", "LOC"}, frm.lstColumn.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
                 Assert.Equal("", msg.All)
+
+                frm.tabTool.SelectedTab = frm.tabObjects
+                frm.lstTable.Items(1).Selected = True
+                Assert.Equal({"EMPNO", "ENAME", "JOB", "SAL", "COMM", "HIREDATE", "DEPTNO"}, frm.lstColumn.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+
+                ' A click on a table after the server has ended the connection reports it and ends the session.
+                EndServerSession()
+                frm.lstTable.Items(1).Selected = False
+                frm.lstTable.Items(0).Selected = True
+                Assert.Equal(2, msg.Texts.Count)
+                Assert.False(gclsDBSession.P_DbStatus)
             End Using
         End Using
     End Sub
@@ -115,13 +126,7 @@ Public Class DatabaseTests
         Using folder As New TempFolder(), msg As New MsgBoxAnswerer()
             Using frm = ShowMain()
                 Connect(frm, msg)
-                ' The server ends the program's connection, as when it is restarted.
-                Using conOther As New Npgsql.NpgsqlConnection("Host=localhost;Database=demo;Username=" & DEMO_USER & ";Password=" & DEMO_PASSWORD & ";Pooling=false")
-                    conOther.Open()
-                    Using cmd As New Npgsql.NpgsqlCommand("select pg_terminate_backend(pid) from pg_stat_activity where usename = current_user and pid <> pg_backend_pid()", conOther)
-                        cmd.ExecuteNonQuery()
-                    End Using
-                End Using
+                EndServerSession()
 
                 frm.txtSql.Text = "select * from dept"
                 frm.ExeSql()
@@ -151,6 +156,16 @@ Public Class DatabaseTests
                                  File.ReadAllLines(strFile))
                 Next
                 Assert.Equal(3, msg.Texts.FindAll(Function(t) t.Contains("ファイル作成が完了しました")).Count)
+
+                ' A value that does not fit a Decimal stops the export; the file is closed all the same.
+                Dim strBad = Path.Combine(folder.Path, "bad.csv")
+                Dim objBad As New ExeOLE()
+                Dim rdrBad = objBad.ExeSql("select ename, 1e40 from emp", gclsDBSession.oraConn)
+                objBad.csvSql(rdrBad, strBad, "")
+                rdrBad.Close()
+                Assert.Contains("CSV出力", msg.Texts.Last())
+                Using fs As New FileStream(strBad, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                End Using
             End Using
         End Using
     End Sub

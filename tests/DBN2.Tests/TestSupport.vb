@@ -103,6 +103,16 @@ Public Module FormSupport
         login.btnOK.PerformClick()
     End Sub
 
+    ''' <summary>The server ends the program's connection, as when it is restarted.</summary>
+    Public Sub EndServerSession()
+        Using conOther As New Npgsql.NpgsqlConnection("Host=localhost;Database=demo;Username=" & DEMO_USER & ";Password=" & DEMO_PASSWORD & ";Pooling=false")
+            conOther.Open()
+            Using cmd As New Npgsql.NpgsqlCommand("select pg_terminate_backend(pid) from pg_stat_activity where usename = current_user and pid <> pg_backend_pid()", conOther)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>Connects the main window through データベース > 接続... and the login dialog.</summary>
     Public Sub Connect(frm As frmMain, msg As MsgBoxAnswerer)
         msg.Dialog = Sub(dlg) FillLogin(dlg, DEMO_USER, DEMO_PASSWORD, DEMO_HOST)
