@@ -33,6 +33,6 @@ Public Class DBNMessage
     End Sub
     Function Question(ByVal strMsg As String, ByVal mbsDefault As MsgBoxStyle) As Integer
         ' Returns the MsgBoxResult of a Yes/No box.
-        Question = MsgBox(strMsg, vbQuestion Or vbYesNo, "DBナース -[ 問い合わせ]")
+        Question = MsgBox(strMsg, vbQuestion Or vbYesNo Or mbsDefault, "DBナース -[ 問い合わせ]")
     End Function
 End Class

@@ -32,7 +32,7 @@ Public Class ExtFile
 
     Public Sub Save()
 
-        Dim sw As New System.IO.StreamWriter(strName)
+        Dim sw As New System.IO.StreamWriter(strName, False, System.Text.Encoding.Default)
         sw.Write(strContents)
 
         sw.Close()

@@ -51,7 +51,7 @@ Public Class clsCooperationXMLSetup
     ''' <param name="objXmlNode"></param>
     ''' <remarks></remarks>
     Private Sub SetupMember(ByVal objXmlNode As System.Xml.XmlNode)
-        For Each xmlnodCurrent As XmlNode In objXmlNode.ChildNodes
+        For Each xmlnodCurrent As XmlNode In objXmlNode.SelectNodes("*")
             Dim xmleCurrent As XmlElement = CType(xmlnodCurrent, XmlElement)
             ' 要素名の判断
             Select Case xmleCurrent.Name

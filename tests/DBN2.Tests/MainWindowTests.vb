@@ -51,6 +51,13 @@ Public Class MainWindowTests
             objLoad.Load()
             Assert.Equal(strText, objLoad.strContents)
 
+            ' A file in the system code page is saved back in it.
+            File.WriteAllText(strFile, strText, Encoding.Default)
+            Dim bytes = File.ReadAllBytes(strFile)
+            objLoad.Load()
+            objLoad.Save()
+            Assert.Equal(bytes, File.ReadAllBytes(strFile))
+
             Using frm = ShowMain()
                 frm.txtKaisetsu.Text = "old notes"
                 Dim args As New DragEventArgs(New DataObject(DataFormats.FileDrop, {strFile}), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
@@ -71,6 +78,7 @@ Public Class MainWindowTests
             Assert.Equal(ELEMENTROOT, doc.DocumentElement.Name)
             Assert.Equal(0, doc.DocumentElement.ChildNodes.Count)
 
+            doc.DocumentElement.AppendChild(doc.CreateComment("connection"))
             Dim elm = doc.CreateElement(ELEMENTCONNECTINFO)
             elm.InnerText = "saved"
             doc.DocumentElement.AppendChild(elm)

@@ -78,7 +78,7 @@ Public Class SqlTreeTests
 
     <Fact>
     Public Sub DeleteRefusesTheRootAndAsksBeforeRemovingAnEntry()
-        Using folder As New TempFolder(), msg As New MsgBoxAnswerer(DialogResult.OK, DialogResult.No, DialogResult.Yes)
+        Using folder As New TempFolder(), msg As New MsgBoxAnswerer(DialogResult.OK, DialogResult.No, DialogResult.None, DialogResult.Yes)
             Using frm = ShowMain()
                 Dim sql = MakeFolderWithSql(frm)
                 Dim fld = frm.trvSql.Nodes(0).Nodes(0)
@@ -91,10 +91,15 @@ Public Class SqlTreeTests
                 frm.mniE02.PerformClick()
                 Assert.Equal(1, fld.Nodes.Count)
 
+                ' Enter answers No, the default button of the question.
+                frm.trvSql.SelectedNode = sql
+                frm.mniE02.PerformClick()
+                Assert.Equal(1, fld.Nodes.Count)
+
                 frm.trvSql.SelectedNode = sql
                 frm.mniE02.PerformClick()
                 Assert.Equal(0, fld.Nodes.Count)
-                Assert.Equal(3, msg.Texts.Count)
+                Assert.Equal(4, msg.Texts.Count)
             End Using
             Using frm = ShowMain()
                 Assert.Equal(0, frm.trvSql.Nodes(0).Nodes(0).Nodes.Count)

@@ -30,7 +30,8 @@ End Class
 ''' <summary>
 ''' Answers the dialogs that the code under test shows modally: a WinForms timer ticks inside the
 ''' dialog's modal loop. A message box has its title and text recorded and is closed with the next
-''' queued answer (OK when none is queued); any other modal form is handed to Dialog once.
+''' queued answer (OK when none is queued; None presses Enter, which answers with the focused
+''' button, else the accept button); any other modal form is handed to Dialog once.
 ''' </summary>
 Public NotInheritable Class MsgBoxAnswerer
     Implements IDisposable
@@ -61,7 +62,12 @@ Public NotInheritable Class MsgBoxAnswerer
                 mlstSeen.Add(frm)
                 Dim text = CStr(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm))
                 Texts.Add(frm.Text & ": " & text)
-                frm.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                Dim answer = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                If answer = DialogResult.None Then
+                    DirectCast(If(frm.ActiveControl, frm.AcceptButton), IButtonControl).PerformClick()
+                Else
+                    frm.DialogResult = answer
+                End If
                 Exit For
             ElseIf frm.Modal AndAlso Dialog IsNot Nothing Then
                 mlstSeen.Add(frm)
