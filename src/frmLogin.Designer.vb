@@ -23,7 +23,7 @@ Partial Class frmLogin
     Friend WithEvents cobSet As System.Windows.Forms.Button
     Friend WithEvents lblPasswd As System.Windows.Forms.Label
     Friend WithEvents lblUname As System.Windows.Forms.Label
-    Friend WithEvents btnCnacel As System.Windows.Forms.Button
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents lblHName As System.Windows.Forms.Label
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents clhUserName As System.Windows.Forms.ColumnHeader
@@ -42,7 +42,7 @@ Partial Class frmLogin
         Me.clhHostString = New System.Windows.Forms.ColumnHeader()
         Me.clhUserName = New System.Windows.Forms.ColumnHeader()
         Me.btnOK = New System.Windows.Forms.Button()
-        Me.btnCnacel = New System.Windows.Forms.Button()
+        Me.btnCancel = New System.Windows.Forms.Button()
         Me.cobSet = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -144,22 +144,22 @@ Partial Class frmLogin
         Me.cobSet.TabIndex = 8
         Me.cobSet.Text = "登　録..."
         '
-        'btnCnacel
+        'btnCancel
         '
-        Me.btnCnacel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btnCnacel.Location = New System.Drawing.Point(300, 104)
-        Me.btnCnacel.Name = "btnCnacel"
-        Me.btnCnacel.Size = New System.Drawing.Size(60, 24)
-        Me.btnCnacel.TabIndex = 9
-        Me.btnCnacel.Text = "キャンセル"
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnCancel.Location = New System.Drawing.Point(300, 104)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(60, 24)
+        Me.btnCancel.TabIndex = 9
+        Me.btnCancel.Text = "キャンセル"
         '
         'frmLogin
         '
         Me.AcceptButton = Me.btnOK
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
-        Me.CancelButton = Me.btnCnacel
+        Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(376, 237)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.cobSet, Me.btnCnacel, Me.btnOK, Me.lstLogin, Me.txtHName, Me.txtPasswd, Me.txtUname, Me.lblHName, Me.lblPasswd, Me.lblUname})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.cobSet, Me.btnCancel, Me.btnOK, Me.lstLogin, Me.txtHName, Me.txtPasswd, Me.txtUname, Me.lblHName, Me.lblPasswd, Me.lblUname})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
         Me.MinimizeBox = False

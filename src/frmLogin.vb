@@ -183,7 +183,7 @@ Public Class frmLogin
         End Try
     End Sub
 
-    Private Sub btnCnacel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCnacel.Click
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 

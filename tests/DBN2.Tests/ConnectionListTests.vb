@@ -128,7 +128,7 @@ Public Class ConnectionListTests
                              login.cobSet.PerformClick()
                              Dim item = login.lstLogin.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = "fourth")
                              If item Is Nothing Then
-                                 login.btnCnacel.PerformClick()
+                                 login.btnCancel.PerformClick()
                                  Return
                              End If
                              item.Selected = True
