@@ -326,32 +326,32 @@ Public Class frmMain
     End Sub
 
     '=========================================================================
-    '= 名  称 : mniG01_Click
+    '= 名  称 : mniU01_Click
     '= 機  能 : SQL実行
     '= 注  意 :
     '= 履  歴 :
     '=========================================================================
-    Private Sub mniG01_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniU01.Click
+    Private Sub mniU01_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniU01.Click
         ExeSql()
     End Sub
 
     '=========================================================================
-    '= 名  称 : mniG02_Click
+    '= 名  称 : mniU02_Click
     '= 機  能 : CSV作成
     '= 注  意 :
     '= 履  歴 :
     '=========================================================================
-    Private Sub mniG02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniU02.Click
+    Private Sub mniU02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniU02.Click
         ExeCsv()
     End Sub
 
     '=========================================================================
-    '= 名  称 : mniG04_Click
+    '= 名  称 : mniU04_Click
     '= 機  能 : Excelに保存
     '= 注  意 :
     '= 履  歴 :
     '=========================================================================
-    Private Sub mniG04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniU04.Click
+    Private Sub mniU04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniU04.Click
         ' With Resume Next, a failure in CreateBook still falls through to re-enable the form and
         ' restore the cursor. Otherwise the form would stay disabled.
         On Error Resume Next
