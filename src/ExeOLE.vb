@@ -45,7 +45,6 @@ Public Class ExeOLE
     Sub ToGrid(ByVal grdTarget As DataGrid, ByVal oraReader As OleDbDataReader)
         Dim lngI As Integer
         Dim strFieldType As String
-        Dim blnFlag As Boolean = True
         Dim clsDBNMessage As DBNMessage                                 'DBNエラー
         Dim dtcTemp As DataColumn                                       'データカラム
         Dim dtrTemp As DataRow                                          'データ列
@@ -122,7 +121,7 @@ Public Class ExeOLE
                     strFieldType = oraReader.GetDataTypeName(lngI)
                     If strFieldType = "DBTYPE_NUMERIC" Then
                         '数値型
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             dtrTemp.Item(lngI) = DBNull.Value
                         Else
                             dtrTemp.Item(lngI) = oraReader.GetDecimal(lngI)
@@ -130,7 +129,7 @@ Public Class ExeOLE
 
                     ElseIf strFieldType = "DBTYPE_VARNUMERIC" Then
                         '文字列型（数値のみ）
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             dtrTemp.Item(lngI) = DBNull.Value
                         Else
                             dtrTemp.Item(lngI) = oraReader.GetDecimal(lngI)
@@ -138,21 +137,21 @@ Public Class ExeOLE
 
                     ElseIf strFieldType = "DBTYPE_VARCHAR" Then
                         '文字列
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             dtrTemp.Item(lngI) = DBNull.Value
                         Else
                             dtrTemp.Item(lngI) = oraReader.GetString(lngI)
                         End If
                     ElseIf strFieldType = "DBTYPE_CHAR" Then
                         '文字列
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             dtrTemp.Item(lngI) = DBNull.Value
                         Else
                             dtrTemp.Item(lngI) = oraReader.GetString(lngI)
                         End If
                     ElseIf strFieldType = "DBTYPE_R8" Then
                         '数値型（浮動小数点）
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             dtrTemp.Item(lngI) = DBNull.Value
                         Else
                             ' A Double stored in a Decimal column is converted when it is
@@ -162,7 +161,7 @@ Public Class ExeOLE
                         End If
                     ElseIf strFieldType = "DBTYPE_DBTIMESTAMP" Then
                         '日付型
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             dtrTemp.Item(lngI) = DBNull.Value
                         Else
                             dtrTemp.Item(lngI) = oraReader.GetDateTime(lngI)
@@ -262,7 +261,6 @@ Public Class ExeOLE
         Dim lngI As Integer                                         'レコード数
         Dim strLine As String                                       '1行（レコード）
         Dim strFieldType As String                                  '列タイプ
-        Dim blnFlag As Boolean = True                               '空白 = Null
         Dim clsDBNMessage As DBNMessage                             'DBNエラー
 
         ' The True argument opens in append mode, so rows are added to an existing file, and a
@@ -283,7 +281,7 @@ Public Class ExeOLE
                     '区切り文字のセット
                     If strFieldType = "DBTYPE_NUMERIC" Then
                         '数値型
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
                             strLine &= strDelimita & oraReader.GetDecimal(lngI) & strDelimita
@@ -291,7 +289,7 @@ Public Class ExeOLE
 
                     ElseIf strFieldType = "DBTYPE_VARNUMERIC" Then
                         '数値型
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
                             strLine &= strDelimita & oraReader.GetDecimal(lngI) & strDelimita
@@ -299,7 +297,7 @@ Public Class ExeOLE
 
                     ElseIf strFieldType = "DBTYPE_VARCHAR" Then
                         '文字列型 
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
                             strLine &= strDelimita & Replace(oraReader.GetString(lngI), strDelimita, strDelimita & strDelimita) & strDelimita
@@ -307,7 +305,7 @@ Public Class ExeOLE
 
                     ElseIf strFieldType = "DBTYPE_CHAR" Then
                         '文字列型(固定長)
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
                             strLine &= strDelimita & Replace(oraReader.GetString(lngI), strDelimita, strDelimita & strDelimita) & strDelimita
@@ -315,7 +313,7 @@ Public Class ExeOLE
 
                     ElseIf strFieldType = "DBTYPE_DBTIMESTAMP" Then
                         '日付型 
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
                             ' Dates and numbers are turned into text by concatenation, so they
@@ -325,7 +323,7 @@ Public Class ExeOLE
 
                     ElseIf strFieldType = "DBTYPE_R8" Then
                         '浮動小数型
-                        If oraReader.IsDBNull(lngI) = blnFlag Then
+                        If oraReader.IsDBNull(lngI) Then
                             strLine &= strDelimita & Nothing & strDelimita
                         Else
                             strLine &= strDelimita & oraReader.GetDouble(lngI) & strDelimita

@@ -57,8 +57,6 @@ Partial Public Class frmCsv
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        '定数定義
-        Const l_Pritect As Boolean = True
         Try
             If txtFileName.Text = "" Then
                 Dim dbErr As New DBNMessage
@@ -91,8 +89,8 @@ Partial Public Class frmCsv
             Dim strDelimita As String   '（デリミタ : Delimit 制限（する）の変形）
             ' Double quote is the fallback, so it is used whenever neither none nor single quote
             ' is checked. The designer checks none by default.
-            If rdbNone.Checked = l_Pritect Then strDelimita = "" _
-            Else If rdbSQuote.Checked = l_Pritect Then strDelimita = "'" _
+            If rdbNone.Checked Then strDelimita = "" _
+            Else If rdbSQuote.Checked Then strDelimita = "'" _
             Else strDelimita = ControlChars.Quote
 
             Me.Cursor = Cursors.WaitCursor

@@ -52,10 +52,7 @@ Public Class frmMain
     '= 履  歴 :
     '=========================================================================
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim bolValue As Boolean = False
-        bolValue = True
-        ' bolValue is always True here, so the session is ended only while connected.
-        If gclsDBSession.P_DbStatus = bolValue Then
+        If gclsDBSession.P_DbStatus Then
             gclsDBSession.ExitSession()
         End If
     End Sub
@@ -136,9 +133,7 @@ Public Class frmMain
     '= 履  歴 :
     '=========================================================================
     Private Sub mniV01_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniV01.Click
-        Dim bolValue As Boolean = False
-        bolValue = True
-        If mniV01.Checked = bolValue Then
+        If mniV01.Checked Then
             mniV01.Checked = False
             barTool.Visible = False
         Else
@@ -154,9 +149,7 @@ Public Class frmMain
     '= 履  歴 :
     '=========================================================================
     Private Sub mniV02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniV02.Click
-        Dim bolValue As Boolean = False
-        bolValue = True
-        If mniV02.Checked = bolValue Then
+        If mniV02.Checked Then
             mniV02.Checked = False
             ' Height 0 hides the notes panel. 180 restores it, which differs from the designer
             ' height of 156.
@@ -174,9 +167,7 @@ Public Class frmMain
     '= 履  歴 :
     '=========================================================================
     Private Sub mniV03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniV03.Click
-        Dim bolValue As Boolean = False
-        bolValue = True
-        If mniV03.Checked = bolValue Then
+        If mniV03.Checked Then
             mniV03.Checked = False
             ' Width 0 hides the explorer, and 200 matches the designer width.
             pnlTab.Width = 0
@@ -203,11 +194,9 @@ Public Class frmMain
     '= 履  歴 :
     '=========================================================================
     Private Sub mniE00_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mniE00.Popup
-        Dim bolValue As Boolean = False
-        bolValue = True
         ' Only the selected TabPage is visible, so the edit items are enabled only while the SQL
         ' tree tab is showing.
-        If tabIchiran.Visible = bolValue Then
+        If tabIchiran.Visible Then
             mniE01.Enabled = True
             mniE02.Enabled = True
             mniE03.Enabled = True
@@ -426,10 +415,8 @@ Public Class frmMain
         Dim strSql As String
         Dim strTName As String
         Dim objdr As OleDbDataReader
-        Dim bolValue As Boolean = False
-        bolValue = True
         ' Without a connection a click on a table does nothing.
-        If gclsDBSession.P_DbStatus <> bolValue Then
+        If Not gclsDBSession.P_DbStatus Then
             Exit Sub
         Else
             objExcOLE = New ExeOLE()
@@ -662,9 +649,7 @@ L0:     objMsg = New DBNMessage
         Dim rstResult As OleDbDataReader
         Dim objDB As DBControl
         Dim objMenu As MenuControl
-        Dim bolValue As Boolean = False
         Dim objMSG As DBNMessage
-        bolValue = True
 
         Try
             'SQLを専用変数に格納する。
@@ -689,7 +674,7 @@ L0:     objMsg = New DBNMessage
             strSql = strSql.TrimStart(" "c)
 
             'SELECTから始まるSQL文であること。
-            If strSql.StartsWith("SELECT") <> bolValue Then
+            If Not strSql.StartsWith("SELECT") Then
                 objMSG = New DBNMessage
                 objMSG.Exclamation(9021, "SELECT文のみサポートしています。", "SQL")
                 objMSG = Nothing
@@ -771,8 +756,6 @@ L0:     objMsg = New DBNMessage
         Dim rstResult As OleDbDataReader
         Dim objDB As DBControl
         Dim objMenu As MenuControl
-        Dim bolValue As Boolean = False
-        bolValue = True
         Dim objMSG As DBNMessage
 
         Try
@@ -794,7 +777,7 @@ L0:     objMsg = New DBNMessage
             '先頭のスペースを取り除く
             strSql = strSql.TrimStart(" "c)
 
-            If strSql.StartsWith("SELECT") <> bolValue Then
+            If Not strSql.StartsWith("SELECT") Then
                 objMSG = New DBNMessage
                 objMSG.Exclamation(9021, "SELECT文のみサポートしています。", "CSVファイル作成")
                 objMSG = Nothing
@@ -849,8 +832,6 @@ L0:     objMsg = New DBNMessage
     '= 
     '=========================================================================
     Public Sub CreateSession()
-        Dim bolValue As Boolean = False
-        bolValue = True
         Dim objDB As DBControl
         Dim objMSG As DBNMessage
         Dim objMenu As MenuControl
@@ -869,7 +850,7 @@ L0:     objMsg = New DBNMessage
 
             'ステータスチェック
             'ログイン成功の場合
-            If gclsDBSession.P_DbStatus = bolValue Then
+            If gclsDBSession.P_DbStatus Then
                 ' Success or failure is taken from P_DbStatus after the dialog has closed.
                 objDB = New DBControl
                 '情報を表示
@@ -958,16 +939,13 @@ L0:     objMsg = New DBNMessage
         Dim objdr As OleDbDataReader
         Dim objMsg As DBNMessage
 
-        Dim bolValue As Boolean = False
-        bolValue = True
-
         'テーブル一覧の表示
         lstTable.Items.Clear()
         ' Both lists are cleared before the status check, so no stale tables or columns remain
         ' after a disconnect.
         lstColumn.Items.Clear()
         'ステータスチェック
-        If gclsDBSession.P_DbStatus <> bolValue Then
+        If Not gclsDBSession.P_DbStatus Then
             Exit Sub
         End If
 
