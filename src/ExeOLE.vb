@@ -232,13 +232,11 @@ Public Class ExeOLE
     Sub ToListview(ByVal oraReader As OleDbDataReader, ByVal lstTarget As ListView)
         Dim clsDBNMessage As DBNMessage                 'DBNエラー
         Try
-            Dim i As Integer
             'LstView
             lstTarget.Items.Clear()
             While (oraReader.Read())
                 'ListBox上にレコードを追加する
                 lstTarget.Items.Add(oraReader.GetString(0))
-                i = i + 1
             End While
             'Readerを閉じる
             oraReader.Close()

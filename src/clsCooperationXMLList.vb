@@ -258,7 +258,6 @@ Public Class clsCooperationXMLList
     Public Sub MoveListItem(ByVal lstUser As ListView, ByVal strMove As String)
         Dim Message As New DBNMessage
         Dim XmlNode As XmlNode
-        Dim XmlElement As XmlElement
 
 
         If lstUser.SelectedIndices.Count = 0 Then

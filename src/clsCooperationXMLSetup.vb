@@ -40,7 +40,6 @@ Public Class clsCooperationXMLSetup
         memXmlDoc.Load(strXmlPath)
         'ルート要素の取得
         Dim xmlnodRoot As XmlNode = memXmlDoc.DocumentElement
-        Dim xmleName As XmlElement = CType(xmlnodRoot, XmlElement)
         Call SetupMember(xmlnodRoot)
 
     End Sub

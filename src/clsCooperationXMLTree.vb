@@ -173,7 +173,6 @@ Public Class clsCooperationXMLTree
     ''' <remarks></remarks>
     Public Sub SelectNode(ByVal trnSelectNode As TreeNode)
         Dim XmlNode As XmlNode
-        Dim ElementDoubleBuffer As XmlElement
 
         'SQL内容を抽出
         memSQLText = ""
@@ -184,10 +183,8 @@ Public Class clsCooperationXMLTree
             Exit Sub
         End If
 
-        ElementDoubleBuffer = CType(XmlNode, XmlElement)
-
         ' This tests the element name, not the type attribute that the other methods use.
-        If ElementDoubleBuffer.Name = DBN_Const.ELEMENTSQLTITLE Then
+        If XmlNode.Name = DBN_Const.ELEMENTSQLTITLE Then
             '選択されたノードがSQLの時
             memSQLOutline = XmlNode.SelectSingleNode(DBN_Const.ELEMENTOUTLINE).InnerText  'SQL概要格納
             memSQLText = XmlNode.SelectSingleNode(DBN_Const.ELEMENTSQLTEXT).InnerText     'SQL文格納
@@ -226,9 +223,7 @@ Public Class clsCooperationXMLTree
     ''' <remarks></remarks>
     Private Function MoveXMLNode(ByVal trnCopiedTreeNode As TreeNode, ByVal trnCopyTreeNode As TreeNode, ByVal strDropNodeType As String) As Object
         Dim XmlNode As XmlNode
-        Dim CopyedElement As XmlElement
         Dim ParentNode As XmlNode
-        Dim newElement As XmlElement
 
         '戻り値に格納したまま返す
         XmlNode = SearchXMLForTree(trnCopiedTreeNode)
@@ -236,7 +231,6 @@ Public Class clsCooperationXMLTree
             MoveXMLNode = Nothing
             Exit Function
         End If
-        CopyedElement = CType(XmlNode, XmlElement)
         ParentNode = SearchXMLForTree(trnCopyTreeNode)
         If ParentNode Is Nothing Then  '中身が存在しない（デフォルトのSQLファイルが異常）時
             MoveXMLNode = Nothing
@@ -279,7 +273,6 @@ Public Class clsCooperationXMLTree
         Dim newOutlineElement As XmlElement
         Dim newSQLElement As XmlElement
         Dim newTreeNode As New TreeNode
-        Dim nodeType As String
         Dim parentAttr As String
 
         If trvSql.SelectedNode Is Nothing Then   'ノードが選択されていない時

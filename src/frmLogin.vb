@@ -146,7 +146,7 @@ Public Class frmLogin
                 gclsDBSession.P_DbStatus = True
                 'インスタンス名にを取得できない場合、ホスト文字列をインスタンス名とする
                 If gclsDBSession.P_InstName = "" Then
-                    gclsDBSession.P_InstName = CStr(txthname.Text)
+                    gclsDBSession.P_InstName = txthname.Text
                 End If
                 ' The dialog closes only on success. After a failure it stays open so the user can
                 ' retry.

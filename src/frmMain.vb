@@ -568,7 +568,7 @@ L0:
         objDBN = New DBNDialog
 
         ' The default name is proposed, and an empty result means the dialog was cancelled.
-        strFileName = CStr(objDBN.SaveFile(strFileName, strTitle, strFilter))
+        strFileName = objDBN.SaveFile(strFileName, strTitle, strFilter)
         objDBN = Nothing
         'キャンセルの場合
         If strFileName = "" Then Exit Sub
@@ -647,7 +647,6 @@ L0:     objMsg = New DBNMessage
         Dim strSql As String
         Dim objExcOLE As ExeOLE
         Dim rstResult As OleDbDataReader
-        Dim objDB As DBControl
         Dim objMenu As MenuControl
         Dim objMSG As DBNMessage
 
@@ -752,9 +751,6 @@ L0:     objMsg = New DBNMessage
     '=========================================================================
     Public Sub ExeCsv()
         Dim strSql As String
-        Dim objExcOLE As ExeOLE
-        Dim rstResult As OleDbDataReader
-        Dim objDB As DBControl
         Dim objMenu As MenuControl
         Dim objMSG As DBNMessage
 
@@ -889,7 +885,6 @@ L0:     objMsg = New DBNMessage
     '= 
     '=========================================================================
     Public Sub ExitSession()
-        Dim objDB As DBControl
         Dim objMenu As MenuControl
         Dim objMSG As DBNMessage
         Try
@@ -937,7 +932,6 @@ L0:     objMsg = New DBNMessage
         Dim strTName As String
         Dim objExcOle As ExeOLE
         Dim objdr As OleDbDataReader
-        Dim objMsg As DBNMessage
 
         'テーブル一覧の表示
         lstTable.Items.Clear()

@@ -9,7 +9,6 @@ Public Class frmVersion
 
         Dim tmpOutFile As OutFile = Nothing 'OutFileクラス
         Dim tmpMsg As DBNMessage
-        Dim tmpVercpInfo As VercpInfo  'バージョン情報クラス
         Dim intRet As Integer
         Dim strFileName As String
 
