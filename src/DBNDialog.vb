@@ -42,8 +42,8 @@ Public Class DBNDialog
             dlgSaveFile.CheckPathExists = True
 
             'ダイアログの表示
-            If dlgSaveFile.ShowDialog = 1 Then
-                ' 1 is DialogResult.OK; on any other result the function returns Nothing.
+            If dlgSaveFile.ShowDialog = DialogResult.OK Then
+                ' On any other result the function returns Nothing.
                 SaveFile = dlgSaveFile.FileName
             End If
 
@@ -90,7 +90,7 @@ Public Class DBNDialog
             dlgOpenFile.CheckPathExists = True
 
             'ダイアログの表示
-            If dlgOpenFile.ShowDialog = 1 Then
+            If dlgOpenFile.ShowDialog = DialogResult.OK Then
                 OpenFile = dlgOpenFile.FileName
             End If
 

@@ -6,7 +6,7 @@ Partial Public Class frmCsv
     ''' <summary>
     ''' This must hold the query before OK is pressed, because it is run as given.
     ''' </summary>
-    Public mstrSql As String                ' From A
+    Public mstrSql As String
 
     Public Sub New()
         MyBase.New()
@@ -22,13 +22,13 @@ Partial Public Class frmCsv
             Me.Opacity = 0
 
             'フォームのアイコンに会社のアイコンを設定
-            Dim gc_strPathIcon As String = Application.StartupPath & "\DBN_ICON.ico"
+            Dim strPathIcon As String = Application.StartupPath & "\DBN_ICON.ico"
             Dim objOut As New OutFile
-            Dim intPathIcon As Integer = objOut.Check_File(gc_strPathIcon)
+            Dim intPathIcon As Integer = objOut.Check_File(strPathIcon)
             ' The icon from the startup folder is loaded only when Check_File returns 1. Otherwise
             ' the icon from the designer resources stays.
             If intPathIcon = 1 Then
-                Me.Icon = New System.Drawing.Icon(gc_strPathIcon)
+                Me.Icon = New System.Drawing.Icon(strPathIcon)
             End If
             objOut = Nothing
         Catch ex As Exception

@@ -113,7 +113,7 @@ Public Class frmLogin
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
         Dim clsMessage As DBNMessage '共通メッセージクラス
-        Dim intRes As Boolean
+        Dim blnResult As Boolean
 
         Try
             'μ入力チェック--------------------------------------------------------------------------
@@ -136,10 +136,10 @@ Public Class frmLogin
             End If
 
             'μセッション作成前ステータス-------------------------------------------------------------
-            intRes = gclsDBSession.CreateSession(txtuname.Text, txtpasswd.Text, txthname.Text)
+            blnResult = gclsDBSession.CreateSession(txtuname.Text, txtpasswd.Text, txthname.Text)
 
             'μセッション作成成功ステータス-----------------------------------------------------------
-            If intRes = True Then
+            If blnResult = True Then
                 'μセッション作成後ステータス---------------------------------------------------------------------------------
 
                 '正常にログインすればTrue
